@@ -1,0 +1,42 @@
+' Stand-in for the SQL Server membership database, which can't run here: the accounts of accounts.txt
+' (an email and a password a line), kept in memory.
+Public Class MembershipStore
+    Inherits SqlMembershipProvider
+
+    Private Class Account
+        Public Name, Password As String
+        Public Failures As New List(Of Date)
+        Public LockoutDate As Date
+    End Class
+
+    Private ReadOnly accounts As New Dictionary(Of String, Account)(StringComparer.OrdinalIgnoreCase)
+
+    Public Overrides Sub Initialize(name As String, config As Collections.Specialized.NameValueCollection)
+        MyBase.Initialize(name, config)
+        For Each line As String() In IO.File.ReadAllLines(HttpRuntime.BinDirectory & "accounts.txt").Select(Function(l) l.Split(" "c))
+            accounts(line(0)) = New Account With {.Name = line(0), .Password = line(1)}
+        Next
+    End Sub
+
+    Public Overrides Function GetUser(username As String, userIsOnline As Boolean) As MembershipUser
+        If Not accounts.ContainsKey(username) Then Return Nothing
+        Dim a As Account = accounts(username)
+        Return New MembershipUser(Name, a.Name, a.Name, a.Name, Nothing, Nothing, True, a.LockoutDate > Date.MinValue, Date.Now, Date.Now, Date.Now, Date.Now, a.LockoutDate)
+    End Function
+
+    Public Overrides Function ValidateUser(username As String, password As String) As Boolean
+        If Not accounts.ContainsKey(username) OrElse accounts(username).LockoutDate > Date.MinValue Then Return False
+        Dim a As Account = accounts(username)
+        a.Failures.RemoveAll(Function(d) a.Password = password OrElse d.AddMinutes(PasswordAttemptWindow) < Date.Now)
+        If a.Password = password Then Return True
+        a.Failures.Add(Date.Now)
+        If a.Failures.Count >= MaxInvalidPasswordAttempts Then a.LockoutDate = Date.Now
+        Return False
+    End Function
+
+    Public Overrides Function UnlockUser(userName As String) As Boolean
+        accounts(userName).LockoutDate = Date.MinValue
+        accounts(userName).Failures.Clear()
+        Return True
+    End Function
+End Class
