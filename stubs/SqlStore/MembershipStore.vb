@@ -19,16 +19,19 @@ Public Class MembershipStore
     End Sub
 
     Public Overrides Function GetUser(username As String, userIsOnline As Boolean) As MembershipUser
-        If Not accounts.ContainsKey(username) Then Return Nothing
-        Dim a As Account = accounts(username)
+        Dim a As Account = Nothing
+        If Not accounts.TryGetValue(username, a) Then Return Nothing
         Return New MembershipUser(Name, a.Name, a.Name, a.Name, Nothing, Nothing, True, a.LockoutDate > Date.MinValue, Date.Now, Date.Now, Date.Now, Date.Now, a.LockoutDate)
     End Function
 
     Public Overrides Function ValidateUser(username As String, password As String) As Boolean
-        If Not accounts.ContainsKey(username) OrElse accounts(username).LockoutDate > Date.MinValue Then Return False
-        Dim a As Account = accounts(username)
-        a.Failures.RemoveAll(Function(d) a.Password = password OrElse d.AddMinutes(PasswordAttemptWindow) < Date.Now)
-        If a.Password = password Then Return True
+        Dim a As Account = Nothing
+        If Not accounts.TryGetValue(username, a) OrElse a.LockoutDate > Date.MinValue Then Return False
+        If a.Password = password Then
+            a.Failures.Clear()
+            Return True
+        End If
+        a.Failures.RemoveAll(Function(d) d.AddMinutes(PasswordAttemptWindow) < Date.Now)
         a.Failures.Add(Date.Now)
         If a.Failures.Count >= MaxInvalidPasswordAttempts Then a.LockoutDate = Date.Now
         Return False
