@@ -79,9 +79,8 @@ Public Class CydeTec_Login
 #End Region
 
     Protected Sub Login_Error(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Error
-        Dim objErr As Exception = Server.GetLastError()
         Diagnostics.CurrentContext.PageName = "CydeTec/Login.aspx"
-        Diagnostics.CurrentContext.SendErrorEmail(objErr)
+        Diagnostics.CurrentContext.SendErrorEmail(Server.GetLastError())
     End Sub
 
     Protected Sub Login_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
@@ -104,8 +103,7 @@ Public Class CydeTec_Login
             If CBool(Request.Browser("IsMobileDevice")) Then
                 Response.Redirect("~/mobile/cydetec/login.aspx")
             ElseIf Request.Headers("User-Agent") IsNot Nothing Then
-                Dim deviceDetect As DeviceDetector = New DeviceDetector
-                If deviceDetect.IsMobileDevice(Request.UserAgent) Then
+                If New DeviceDetector().IsMobileDevice(Request.UserAgent) Then
                     Response.Redirect("~/mobile/cydetec/login.aspx")
                 End If
             End If
